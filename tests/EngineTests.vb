@@ -17,7 +17,7 @@ Public Class EngineTests
     End Function
 
     <Fact> Sub LoadShowsIdAndType()
-        Dim info As Engine.EngineIDInfo, loaded As Boolean
+        Dim info As New Engine.EngineIDInfo, loaded As Boolean
         Dim eng As New Engine("stub", Stub)
         AddHandler eng.EngineLoadOver, Sub(n, i)
                                            info = i
@@ -61,7 +61,7 @@ Public Class EngineTests
     End Sub
 
     <Fact> Sub ReadOverRules()
-        Dim info As Engine.EngineIDInfo, resigned As String = Nothing, moves As New List(Of String)
+        Dim info As New Engine.EngineIDInfo, resigned As String = Nothing, moves As New List(Of String)
         Dim eng As New Engine("echo", "/bin/cat")
         AddHandler eng.EngineLoadOver, Sub(n, i) info = i
         AddHandler eng.EngineResign, Sub(n) resigned = n
