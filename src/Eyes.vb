@@ -24,7 +24,9 @@ Public Class Eyes
             ' SPoint (30,30), TSize 10x10 and cell (1,2), it is x=70, y=120, size 20x20. It must
             ' lie inside SBMP.
             ro = New Rectangle(Points(i).X * BSize.Width + SPoint.X - TSize.Width, Points(i).Y * BSize.Height + SPoint.Y - TSize.Height, TSize.Width * 2, TSize.Height * 2)
-            myEyes(i).Table = EyeBase.Look(SBMP.Clone(ro, SBMP.PixelFormat))
+            Using b As Bitmap = SBMP.Clone(ro, SBMP.PixelFormat)
+                myEyes(i).Table = EyeBase.Look(b)
+            End Using
         Next
     End Sub
 
@@ -41,10 +43,12 @@ Public Class Eyes
                 ' The outline is drawn after the cell is cloned, so this cell's sample does not
                 ' include it.
                 If drawrect Then
-                    Dim grap = Graphics.FromImage(bmp)
-                    grap.DrawRectangle(Pens.White, ro)
+                    Using grap = Graphics.FromImage(bmp)
+                        grap.DrawRectangle(Pens.White, ro)
+                    End Using
                 End If
                 Names(i, j) = Look(b)
+                b.Dispose()
             Next
         Next
 

@@ -12,13 +12,16 @@ Public Class FrmHero
     End Sub
 
     Private Sub BtnLearn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnLearn.Click
-        MyEyes = New Eyes(ScreenShot(), New Point(ReadSize(TxtSPoint)), ReadSize(TxtBSize), ReadSize(TxtTSize))
+        Using shot As Bitmap = ScreenShot()
+            MyEyes = New Eyes(shot, New Point(ReadSize(TxtSPoint)), ReadSize(TxtBSize), ReadSize(TxtTSize))
+        End Using
         Say("已学习棋子")
     End Sub
 
     Private Sub BtnGo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnGo.Click
         Dim bmp As Bitmap = ScreenShot()
         Dim fen As String = MyEyes.LookAll(bmp, True)
+        If PicBoard.Image IsNot Nothing Then PicBoard.Image.Dispose()
         PicBoard.Image = bmp
         Say("FEN: " & fen)
         MyEngine.Go("position fen " & fen, NumDepth.Value, ChkTime.Checked)
@@ -61,6 +64,8 @@ Public Class FrmHero
     Private Function ScreenShot() As Bitmap
         Dim b As Rectangle = Screen.PrimaryScreen.Bounds
         ScreenShot = New Bitmap(b.Width, b.Height)
-        Graphics.FromImage(ScreenShot).CopyFromScreen(b.Location, Point.Empty, b.Size)
+        Using g As Graphics = Graphics.FromImage(ScreenShot)
+            g.CopyFromScreen(b.Location, Point.Empty, b.Size)
+        End Using
     End Function
 End Class
