@@ -32,13 +32,12 @@ Public Class Eyes
 
     Function LookAll(ByVal bmp As Bitmap, Optional ByVal drawrect As Boolean = False) As String
         Dim i As Integer, j As Integer
-        ' This is a 9-column by 10-row board, and it hides the Names field.
-        Dim Names(8, 9) As String
+        ' This is a 9-column by 10-row board.
+        Dim Board(8, 9) As String
 
         For i = 0 To 8
             For j = 0 To 9
-                Dim p As New Point(i, j)
-                Dim ro As Rectangle = New Rectangle(p.X * _BSize.Width + _SPoint.X - _TSize.Width, p.Y * _BSize.Height + _SPoint.Y - _TSize.Height, _TSize.Width * 2, _TSize.Height * 2)
+                Dim ro As Rectangle = New Rectangle(i * _BSize.Width + _SPoint.X - _TSize.Width, j * _BSize.Height + _SPoint.Y - _TSize.Height, _TSize.Width * 2, _TSize.Height * 2)
                 Dim b As Bitmap = bmp.Clone(ro, bmp.PixelFormat)
                 ' The outline is drawn after the cell is cloned, so this cell's sample does not
                 ' include it.
@@ -47,43 +46,43 @@ Public Class Eyes
                         grap.DrawRectangle(Pens.White, ro)
                     End Using
                 End If
-                Names(i, j) = Look(b)
+                Board(i, j) = Look(b)
                 b.Dispose()
             Next
         Next
 
         LookAll = String.Empty
         For j = 0 To 9
-            Dim tmp As String = String.Empty, SpaceCount As Integer = 0
+            Dim Row As String = String.Empty, SpaceCount As Integer = 0
             For i = 0 To 8
-                If Names(i, j) = Space(1) Then
+                If Board(i, j) = Space(1) Then
                     SpaceCount += 1
                 Else
                     ' Each run of empty cells becomes a digit. For example, three blanks and then
                     ' "k" give "3k".
-                    tmp = tmp & IIf(SpaceCount = 0, String.Empty, SpaceCount) & Names(i, j)
+                    Row = Row & IIf(SpaceCount = 0, String.Empty, SpaceCount) & Board(i, j)
                     SpaceCount = 0
                 End If
             Next
-            LookAll = LookAll & tmp & IIf(SpaceCount = 0, String.Empty, SpaceCount) & IIf(j = 9, String.Empty, "/")
+            LookAll = LookAll & Row & IIf(SpaceCount = 0, String.Empty, SpaceCount) & IIf(j = 9, String.Empty, "/")
         Next
         ' The side to move and the other fields are always fixed.
         Return LookAll & " w - - 0 3"
     End Function
 
     Private Function Look(ByVal bmp As Bitmap) As String
-        Dim bt As ArrayList = EyeBase.Look(bmp)
+        Dim Table As ArrayList = EyeBase.Look(bmp)
         ' The first match in Names order wins. If nothing matches, a space stands for an empty
         ' cell.
         For Each myeye As EyeBase In myEyes
-            If TooArray(myeye.Table, bt) Then
+            If SameTable(myeye.Table, Table) Then
                 Return myeye.Name
             End If
         Next
         Return Space(1)
     End Function
 
-    Private Function TooArray(ByVal arr1 As ArrayList, ByVal arr2 As ArrayList) As Boolean
+    Private Function SameTable(ByVal arr1 As ArrayList, ByVal arr2 As ArrayList) As Boolean
         ' Only the length of the shorter table is compared, so a matching prefix counts as equal.
         ' An empty table always returns True.
         Dim Max As Integer = IIf(arr1.Count < arr2.Count, arr1.Count - 1, arr2.Count - 1)
