@@ -115,7 +115,7 @@ Public Class Engine
     Private Sub EngPipe_ReadOver(ByVal mInfo As String) Handles EngPipe.ReadLine
         ' Lower-casing makes the matches case-insensitive, so the id fields are also stored in
         ' lower case.
-        Dim tmp As String, eMove As String = mInfo.ToLower
+        Dim Ponder As String, eMove As String = mInfo.ToLower
         If InStr(eMove, "id name") > 0 Then
             Me.EngIDInfo.idName = eMove.Replace("id name", String.Empty).Trim
         ElseIf InStr(eMove, "id copyright") > 0 Then
@@ -144,19 +144,18 @@ Public Class Engine
             If InStr(eMove, "resign") > 0 Then
                 RaiseEvent EngineResign(Me.Name)
             Else
-                tmp = String.Empty
                 If InStr(eMove, "ponder") > 0 Then
                     ' The ponder move starts 7 characters after "ponder" (6 letters plus a space).
                     ' For example, "bestmove h2e2 ponder h9g7" gives "h9g7".
-                    tmp = Mid(eMove, InStr(eMove, "ponder") + 7, 4).Trim
+                    Ponder = Mid(eMove, InStr(eMove, "ponder") + 7, 4).Trim
                 Else
-                    tmp = String.Empty
+                    Ponder = String.Empty
                 End If
                 ' Position 9 follows the 8 letters of "bestmove", so " h2e2" trims to "h2e2". A
                 ' result that is not 4 characters long raises no event.
                 eMove = Mid(eMove, 9, 5).Trim
                 If eMove.Length = 4 Then
-                    RaiseEvent EngineBestmove(eMove, tmp)
+                    RaiseEvent EngineBestmove(eMove, Ponder)
                 End If
             End If
         End If
