@@ -13,8 +13,8 @@ Public Class EyeBase    '基于眼睛对象
         Stp = IIf([Step] > 0, [Step], 1)
         ' Samples are taken column by column. Tables are compared by index, so both tables must
         ' use the same size and step.
-        For i = 0 To Size.Width Step [Step]
-            For j = 0 To Size.Height Step [Step]
+        For i = 0 To Size.Width Step Stp
+            For j = 0 To Size.Height Step Stp
                 ArgbTable.Add(bmp.GetPixel(i, j).ToArgb)
             Next
         Next
